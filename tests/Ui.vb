@@ -33,6 +33,7 @@ Friend Module Ui
         End Using
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
+
     'Clicks button; a timer closes each other window that opens, after answer has seen it. Returns their titles.
     Function Click(button As Button, Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim titles As New List(Of String)
