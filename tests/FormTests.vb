@@ -41,9 +41,14 @@ Public Class FormTests
         Hg(repo, "rm -q gone.txt")
         Hg(repo, "commit -u tester -m remove")
         Dim target = NewFolder()
+        Dim unchanged = NewFolder()
         Run(Sub()
                 Using form = Open(repo, "0", target)
                     Assert.Equal({"File not found", Untitled}, Click(form.btnRun))
+
+                    form.tbFromRev.Text = "2"
+                    form.tbTargetPath.Text = unchanged
+                    Assert.Equal({Untitled}, Click(form.btnRun))
                 End Using
             End Sub)
         Assert.Equal("2", File.ReadAllText(Path.Combine(target, "a.txt")))
