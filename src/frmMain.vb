@@ -110,6 +110,7 @@ Public Class frmMain
         ' Stdout is read to the end before WaitForExit, so hg cannot block on a full output pipe.
         outputFile.Write(p.StandardOutput.ReadToEnd)
         p.WaitForExit()
+        p.Close()
         outputFile.Close()
 
         ' Cleared before parsing, so a run with no changes leaves the list empty.
