@@ -152,21 +152,21 @@ Public Class frmMain
 
     Private Sub CopyFileToTarget()
         ' copy and or create all found files into the target directory.
-        Dim outt As String = ""
+        Dim targetFile As String = ""
         Dim indexoflast As Integer = 0
-        Dim nowtargeterDir As String = ""
+        Dim targetDir As String = ""
 
         For i As Integer = 0 To lstFiles.Items.Count - 1
             'construct target dir for file
-            outt = tbTargetPath.Text & "\" & lstFiles.Items(i).ToString
+            targetFile = tbTargetPath.Text & "\" & lstFiles.Items(i).ToString
             'calculate target dir for file
-            indexoflast = outt.LastIndexOf("\")
+            indexoflast = targetFile.LastIndexOf("\")
             ' Mid is 1-based and LastIndexOf is 0-based, so this keeps everything before the last
             ' backslash. For example, "C:\out\src\a.vb" has its last backslash at index 10, giving
             ' "C:\out\src".
-            nowtargeterDir = Mid(outt, 1, indexoflast)
+            targetDir = Mid(targetFile, 1, indexoflast)
             'create new dir if not exists
-            If Directory.Exists(nowtargeterDir) = False Then Directory.CreateDirectory(nowtargeterDir)
+            If Directory.Exists(targetDir) = False Then Directory.CreateDirectory(targetDir)
             'copy file in dir if it exists in MainPath, otherwise note its missing (may be rename or deleted). 
             If File.Exists(tbMainPath.Text & "\" & lstFiles.Items(i).ToString) = True Then
                 ' Overwrites any existing copy in the target.
